@@ -357,6 +357,9 @@ Public Class frmMain
     End Sub
 
     Private Sub GetState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetState.Click
+        Dim resstr As String
+        resstr = "State:" + Format(ucOposCtrl.State, "")
+        txtResult.Text = resstr
     End Sub
 
     Private Sub capDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles capDisplay.Click
