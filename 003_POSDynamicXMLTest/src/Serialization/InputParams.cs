@@ -168,7 +168,6 @@ namespace POSDynamicXMLTest.Serialization
         /// PrintNormal print string.
         /// </summary>
         [XmlAttribute(AttributeName="Pre")]
-        [Obsolete("PrintNormal compatiblity")]
         public string PreAction
         {
             get { return m_preAction; }
@@ -176,7 +175,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="FieldID")]
-        [Obsolete("PrintNormal compatiblity")]
         public string FieldID
         {
             get { return m_fieldID; }
@@ -188,7 +186,6 @@ namespace POSDynamicXMLTest.Serialization
         /// renaming them stops those values from loading.
         /// </summary>
         [XmlAttribute(AttributeName="Pre-OPOS")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Pre_OPOS
         {
             get { return m_Pre_OPOS; }
@@ -196,7 +193,6 @@ namespace POSDynamicXMLTest.Serialization
         }
         
         [XmlAttribute(AttributeName="OPOS-Befehl")]
-        [Obsolete("PrintNormal compatiblity")]
         public string OPOSCommand
         {
             get { return m_OPOSCommand; }
@@ -211,7 +207,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="Symbology")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Symbology
         {
             get { return m_symbology; }
@@ -219,7 +214,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName = "Height")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Height
         {
             get { return m_height; }
@@ -227,7 +221,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="Width")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Width
         {
             get { return m_width; }
@@ -235,7 +228,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="Alignment")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Alignment
         {
             get { return m_alignment; }
@@ -243,7 +235,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="Textposition")]
-        [Obsolete("PrintNormal compatiblity")]
         public string TextPosition
         {
             get { return m_textPosition; }
@@ -251,7 +242,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="Data")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Data
         {
             get { return m_data; }
@@ -259,7 +249,6 @@ namespace POSDynamicXMLTest.Serialization
         }
 
         [XmlAttribute(AttributeName="Post")]
-        [Obsolete("PrintNormal compatiblity")]
         public string Post
         {
             get { return m_post; }
