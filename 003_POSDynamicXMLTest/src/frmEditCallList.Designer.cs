@@ -162,7 +162,6 @@ namespace POSDynamicXMLTest
             this.grdParameters.Size = new System.Drawing.Size(560, 304);
             this.grdParameters.TabIndex = 6;
             this.grdParameters.CellValueChanged += new System.Windows.Forms.DataGridViewCellEventHandler(this.grdParameters_CellValueChanged);
-            this.grdParameters.DataError += new System.Windows.Forms.DataGridViewDataErrorEventHandler(this.grdParameters_DataError);
             // 
             // colParameter
             // 

@@ -166,16 +166,29 @@ namespace POSDynamicXMLTest
         private void AddParameterRow(SingleCall call, string name, ParameterSupport support)
         {
             int number = grdParameters.Rows.Count + 1;
-            int index = grdParameters.Rows.Add(name, call.GetParameterEntry(number, true), call.GetParameterEntry(number, false));
+            string inValue = call.GetParameterEntry(number, true);
+            DataGridViewRow row = new DataGridViewRow();
+            row.CreateCells(grdParameters, name, inValue, call.GetParameterEntry(number, false));
             if (null != support && support.DropDownValues.Count > 0)
             {
+                // The stored value stays selectable even when it is not one of the hints.
+                List<DropDownValue> values = new List<DropDownValue>(support.DropDownValues);
+                if (!values.Exists(value => value.InternalValue == inValue))
+                {
+                    DropDownValue stored = new DropDownValue();
+                    stored.InternalValue = inValue;
+                    stored.DisplayValue = inValue;
+                    values.Insert(0, stored);
+                }
                 DataGridViewComboBoxCell cell = new DataGridViewComboBoxCell();
                 cell.DisplayMember = "DisplayValue";
                 cell.ValueMember = "InternalValue";
-                cell.DataSource = support.DropDownValues;
-                cell.Value = call.GetParameterEntry(number, true);
-                grdParameters.Rows[index].Cells[colIn.Index] = cell;
+                cell.DataSource = values;
+                cell.Value = inValue;
+                row.Cells.RemoveAt(colIn.Index);
+                row.Cells.Insert(colIn.Index, cell);
             }
+            grdParameters.Rows.Add(row);
         }
 
         private void grdParameters_CellValueChanged(object sender, DataGridViewCellEventArgs e)
@@ -184,14 +197,18 @@ namespace POSDynamicXMLTest
             {
                 return;
             }
-            object value = grdParameters.Rows[e.RowIndex].Cells[e.ColumnIndex].Value;
+            DataGridViewCell cell = grdParameters.Rows[e.RowIndex].Cells[e.ColumnIndex];
+            object value = cell.Value;
+            if (cell is DataGridViewComboBoxCell)
+            {
+                // Mono's grid commits the shown text of a picked hint; the call stores its value.
+                DropDownValue picked = ((List<DropDownValue>)((DataGridViewComboBoxCell)cell).DataSource).Find(hint => hint.DisplayValue == (string)value);
+                if (null != picked)
+                {
+                    value = picked.InternalValue;
+                }
+            }
             CurrentCall.SetParameterEntry(e.RowIndex + 1, e.ColumnIndex == colIn.Index, null == value ? string.Empty : value.ToString());
-        }
-
-        private void grdParameters_DataError(object sender, DataGridViewDataErrorEventArgs e)
-        {
-            // A stored value that is not among the hint values stays as it is.
-            e.ThrowException = false;
         }
 
         private void txtComment_TextChanged(object sender, EventArgs e)

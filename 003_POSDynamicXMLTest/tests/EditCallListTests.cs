@@ -57,7 +57,7 @@ namespace POSDynamicXMLTest.Tests
             DataGridView parameters = Control<DataGridView>("grdParameters");
             Assert.Equal(3, parameters.Rows.Count);
             DataGridViewComboBoxCell hint = Assert.IsType<DataGridViewComboBoxCell>(parameters.Rows[0].Cells[1]);
-            hint.Value = "10000";
+            hint.Value = "10000 last result";
             parameters.Rows[1].Cells[2].Value = "0";
             parameters.Rows[2].Cells[2].Value = "OPOS_SUCCESS";
 
