@@ -122,7 +122,7 @@ namespace POSDynamicXMLTest
             }
             if (!chkIsTestExtensionMethod.Checked)
             {
-                commands.AddRange(new string[] { "CheckEventStates", "ResetEventStatistic", "SetEventHandlingOnError" });
+                commands.AddRange(TestEngine.TestEngine.ScriptHelpers);
             }
             commands.Sort();
             cboCommand.Items.Clear();

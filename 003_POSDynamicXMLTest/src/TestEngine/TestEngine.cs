@@ -22,7 +22,7 @@ namespace POSDynamicXMLTest.TestEngine
         /// <summary>
         /// The engine's own methods that a script may call; FindComponentMethod finds them too.
         /// </summary>
-        private static readonly string[] ScriptHelpers = { "CheckEventStates", "ResetEventStatistic", "SetEventHandlingOnError" };
+        internal static readonly string[] ScriptHelpers = { "CheckEventStates", "ResetEventStatistic", "SetEventHandlingOnError" };
 
         private static readonly string[] TrappedEvents = { "StatusUpdateEvent", "OutputCompleteEvent", "ErrorEvent", "DirectIOEvent" };
 
