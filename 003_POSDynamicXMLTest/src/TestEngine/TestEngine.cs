@@ -366,12 +366,12 @@ namespace POSDynamicXMLTest.TestEngine
         {
             DateTime started = DateTime.Now;
             StepStatus status = StepStatus.Succeeded;
-            int instanceID = string.IsNullOrEmpty(call.InParams.Instance) ? 1 : int.Parse(call.InParams.Instance);
             StringBuilder description = new StringBuilder();
             description.AppendFormat(ResMan.GetString(ResConsts.TE_L_MethodEvalCallReturn_Header), call.Comment, call.InParams.Command);
-            description.AppendFormat(ResMan.GetString(ResConsts.TE_L_InstanceDescription), instanceID);
             try
             {
+                int instanceID = string.IsNullOrEmpty(call.InParams.Instance) ? 1 : int.Parse(call.InParams.Instance);
+                description.AppendFormat(ResMan.GetString(ResConsts.TE_L_InstanceDescription), instanceID);
                 string command = call.InParams.Command.ToUpper();
                 MethodInfo method = call.IsTestExtensionMethod ? FindExtensionMethod(command) : FindComponentMethod(command);
                 if (null != method)
