@@ -178,9 +178,8 @@ namespace POSDynamicXMLTest
         {
             if (null != grdTestSpex.CurrentRow)
             {
-                // Removing the row from the bound grid also removes the step from the underlying
-                // list.
-                grdTestSpex.Rows.Remove(grdTestSpex.CurrentRow);
+                // The step is removed from the bound list; the grid drops its row in turn.
+                TestEngine.TestSequence.TestStepList.Remove(CurrentTest);
             }
         }
 
@@ -199,6 +198,7 @@ namespace POSDynamicXMLTest
                 int index = TestEngine.TestSequence.TestStepList.IndexOf(CurrentTest);
                 TestEngine.TestSequence.TestStepList.Insert(index + 1, m_clipBoardEntry);
             }
+            m_clipBoardEntry.Engine = m_testEngine;
             m_clipBoardEntry = null;
         }
 
@@ -458,7 +458,7 @@ namespace POSDynamicXMLTest
             {
                 try
                 {
-                    TestEngine.TestDefinitionFile = txtFileName.Text;
+                    MaskToBusinessObject();
                     TestEngine.Persist();
                 }
                 catch (Exception)

@@ -161,6 +161,20 @@ namespace POSDynamicXMLTest.Tests
         }
 
         [Fact]
+        public void AMissingIniFileEndsTheRunWithErrorsBeforeAnyCall()
+        {
+            m_spec.Spec(SpecFolder.Scale, "<TEST COMMENT='t' TEST_CALLS='calls.xml'/>").Calls("calls.xml", SpecFolder.OpenClaimEnable);
+            TestEngine.TestEngine engine = m_spec.Engine();
+            engine.DriverINIFileToUse = Path.Combine(m_spec.Folder, "missing.ini");
+
+            engine.Start();
+            engine.Stop();
+
+            Assert.Equal(EngingeStatus.CompletedWithErrors, engine.Status);
+            Assert.Contains("missing.ini", m_spec.Steps.Single().Description);
+        }
+
+        [Fact]
         public void TheStepListArgumentRunsOnlyThatTest()
         {
             m_spec.Spec(SpecFolder.Scale, "<TEST COMMENT='first' TEST_CALLS='a.xml'/><TEST COMMENT='second' TEST_CALLS='b.xml'/>")

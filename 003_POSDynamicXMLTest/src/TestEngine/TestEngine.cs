@@ -281,8 +281,17 @@ namespace POSDynamicXMLTest.TestEngine
             }
             if (!string.IsNullOrEmpty(m_driverINIFileToUse))
             {
-                string moduleFolder = Path.GetDirectoryName(COMUtils.GetPath4InprocProgID(m_testSequence.ProgID));
-                File.Copy(m_driverINIFileToUse, Path.Combine(moduleFolder, Path.GetFileName(m_driverINIFileToUse)), true);
+                try
+                {
+                    string moduleFolder = Path.GetDirectoryName(COMUtils.GetPath4InprocProgID(m_testSequence.ProgID));
+                    File.Copy(m_driverINIFileToUse, Path.Combine(moduleFolder, Path.GetFileName(m_driverINIFileToUse)), true);
+                }
+                catch (Exception ex)
+                {
+                    m_failed = true;
+                    ReportStep(StepStatus.Error, TimeSpan.Zero, ex.Message);
+                    return;
+                }
             }
             CreateInstances();
             if (m_generateSourceCode)
