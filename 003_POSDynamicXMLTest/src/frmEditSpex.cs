@@ -178,7 +178,9 @@ namespace POSDynamicXMLTest
         {
             if (null != grdTestSpex.CurrentRow)
             {
-                // The step is removed from the bound list; the grid drops its row in turn.
+                // The step is removed from the bound list; the grid drops its row in turn. An open
+                // cell edit is committed first, or Mono's grid writes it into the next step.
+                grdTestSpex.EndEdit();
                 TestEngine.TestSequence.TestStepList.Remove(CurrentTest);
             }
         }

@@ -67,6 +67,7 @@ namespace POSDynamicXMLTest.Tests
         public void DeleteAndMoveUpChangeTheSavedSpecification()
         {
             SelectRow(1);
+            Control<DataGridView>("grdTestSpex").BeginEdit(true);
             Click("mnuDeleteSingleTest_Click");
             SelectRow(1);
             Click("mnuMoveUp_Click");
