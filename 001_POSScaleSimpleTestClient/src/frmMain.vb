@@ -196,8 +196,8 @@ Public Class frmMain
         Dim intData As Integer
         Dim strParam As String
         Try
-            ' If the command number does not parse, nothing is sent to the device, and the text
-            ' set by ClrLastResult stays in place.
+            ' If the command number does not parse, nothing is sent to the device, and the
+            ' input-format message is shown instead.
             intCommandNumber = Integer.Parse(txtCommandNumber.Text)
             Try
                 intData = Integer.Parse(txtIntDataIn.Text)
@@ -218,7 +218,7 @@ Public Class frmMain
             txtIntDataOut.Text = intData.ToString()
             txtStringDataOut.Text = strParam
         Catch ex As Exception
-
+            FormatErrLastResult()
         End Try
     End Sub
 
