@@ -39,11 +39,13 @@ namespace POSDynamicXMLTest
             // Registry failures must not stop the form from closing.
             try
             {
-                // Stored as DWord so the int casts in the constructor read them back.
-                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "XPos", this.Location.X, Microsoft.Win32.RegistryValueKind.DWord);
-                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "YPos", this.Location.Y, Microsoft.Win32.RegistryValueKind.DWord);
-                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "Width", this.Size.Width, Microsoft.Win32.RegistryValueKind.DWord);
-                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "Height", this.Size.Height, Microsoft.Win32.RegistryValueKind.DWord);
+                // Stored as DWord so the int casts in the constructor read them back. A minimized
+                // or maximized window stores the bounds it has in its normal state.
+                System.Drawing.Rectangle bounds = this.WindowState == FormWindowState.Normal ? this.Bounds : this.RestoreBounds;
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "XPos", bounds.X, Microsoft.Win32.RegistryValueKind.DWord);
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "YPos", bounds.Y, Microsoft.Win32.RegistryValueKind.DWord);
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "Width", bounds.Width, Microsoft.Win32.RegistryValueKind.DWord);
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\\Software\\Ixnenor\\POSDynamicXMLTool\\frmDetails", "Height", bounds.Height, Microsoft.Win32.RegistryValueKind.DWord);
             }
             catch (Exception)
             {

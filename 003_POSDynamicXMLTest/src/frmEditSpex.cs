@@ -432,13 +432,13 @@ namespace POSDynamicXMLTest
 
             if (fileName.Length > 0)
             {
-                // Relative paths are resolved against BaseTestfilePath by temporarily switching
-                // the process working directory. The previous directory is restored afterwards,
-                // but if GetFullPath throws it stays switched.
+                // Relative paths are resolved against the step's working directory by temporarily
+                // switching the process working directory. The previous directory is restored
+                // afterwards, but if GetFullPath throws it stays switched.
                 if (!Path.IsPathRooted(fileName) && (null != CurrentTest))
                 {
                     string currentDir = Directory.GetCurrentDirectory();
-                    Directory.SetCurrentDirectory(TestEngine.BaseTestfilePath);
+                    Directory.SetCurrentDirectory(current.WorkingDirectory);
                     fileName = Path.GetFullPath(fileName);
                     Directory.SetCurrentDirectory(currentDir);
                 }
@@ -446,17 +446,17 @@ namespace POSDynamicXMLTest
 
             frmEditCallList editCallList = new frmEditCallList(TestEngine, editedCallList, fileName);
             editCallList.ShowDialog();
+            editCallList.Dispose();
 
         }
 
         /// <summary>
-        /// Returns false only when writing fails. When no row is current nothing is written and the
-        /// method still returns true.
+        /// Returns false only when writing fails. A sequence without steps is written too.
         /// </summary>
         private bool Persist()
         {
             bool ret = true;
-            if (null != CurrentTest)
+            if (null != TestEngine.TestSequence)
             {
                 try
                 {

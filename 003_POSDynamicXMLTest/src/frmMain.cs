@@ -202,10 +202,11 @@ namespace POSDynamicXMLTest
 			// e.g. Dls/Posiflex/*.xml
 			bool startValidation = false;
 
-			string parentDirPath = System.IO.Path.GetDirectoryName(txtTestFilePath.Text);
+			string parentDirPath = String.IsNullOrWhiteSpace(txtTestFilePath.Text) ? null : System.IO.Path.GetDirectoryName(txtTestFilePath.Text);
 			// For "C:\spec.xml", GetDirectoryName yields "C:\" (3 characters), which is rejected.
-			// For "C:\Dls\spec.xml" it yields "C:\Dls" (6 characters), which passes.
-			if(parentDirPath.Length < 4)
+			// For "C:\Dls\spec.xml" it yields "C:\Dls" (6 characters), which passes. An empty path,
+			// or a root that has no parent, is rejected the same way.
+			if(String.IsNullOrEmpty(parentDirPath) || parentDirPath.Length < 4)
 			{
 				// it is a Spex in the root directory, we do not want that
 				MessageBox.Show("Testspezifikationen im Wurzelverzeichnis sind nicht möglich");
@@ -237,6 +238,7 @@ namespace POSDynamicXMLTest
 				{
 					frmEditSpex specForm = new frmEditSpex(txtTestFilePath.Text, engine);
 					specForm.ShowDialog();
+					specForm.Dispose();
 				}
 			}
 		}
@@ -252,18 +254,20 @@ namespace POSDynamicXMLTest
 					RegistryKeyBasePOSDynamicXMLTool, 
 					RegistryValueLastTestSpexFile, txtTestFilePath.Text,
 					Microsoft.Win32.RegistryValueKind.String);
+				// A minimized or maximized window stores the bounds it has in its normal state.
+				Rectangle bounds = WindowState == FormWindowState.Normal ? Bounds : RestoreBounds;
 				Microsoft.Win32.Registry.SetValue(
 					RegistryKeyBasePOSDynamicXMLTool + @"\frmMain", "XPos", 
-					Location.X, Microsoft.Win32.RegistryValueKind.DWord);
+					bounds.X, Microsoft.Win32.RegistryValueKind.DWord);
 				Microsoft.Win32.Registry.SetValue(
 					RegistryKeyBasePOSDynamicXMLTool + @"\frmMain", "YPos", 
-					Location.Y, Microsoft.Win32.RegistryValueKind.DWord);
+					bounds.Y, Microsoft.Win32.RegistryValueKind.DWord);
 				Microsoft.Win32.Registry.SetValue(
 					RegistryKeyBasePOSDynamicXMLTool + @"\frmMain", "Width", 
-					Size.Width, Microsoft.Win32.RegistryValueKind.DWord);
+					bounds.Width, Microsoft.Win32.RegistryValueKind.DWord);
 				Microsoft.Win32.Registry.SetValue(
 					RegistryKeyBasePOSDynamicXMLTool + @"\frmMain", "Height", 
-					Size.Height, Microsoft.Win32.RegistryValueKind.DWord);
+					bounds.Height, Microsoft.Win32.RegistryValueKind.DWord);
 			}
 			catch(Exception)
 			{
@@ -279,6 +283,7 @@ namespace POSDynamicXMLTest
 				// Index 2 is the Description column filled by EngineEventListViewEntry.
 				frmDetailsCheck frm = new frmDetailsCheck(this.lvwResults.SelectedItems[0].SubItems[2].Text);
 				frm.ShowDialog();
+				frm.Dispose();
 			}
 		}
 

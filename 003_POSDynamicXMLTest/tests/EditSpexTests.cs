@@ -89,6 +89,20 @@ namespace POSDynamicXMLTest.Tests
         }
 
         [Fact]
+        public void EditCallsOpensTheListInTheFolderItWasReadFromAfterASaveElsewhere()
+        {
+            Directory.CreateDirectory(Path.Combine(m_spec.Folder, "copy"));
+            Control<TextBox>("txtFileName").Text = Path.Combine(m_spec.Folder, "copy", "spec.xml");
+            Click("cmdSave_Click");
+            DataGridView grid = Control<DataGridView>("grdTestSpex");
+            grid.CurrentCell = grid.Rows[0].Cells[3];
+
+            Form editor = Assert.Single(ModalWindows.CloseEach(() => Click("mnuEditCalls_Click")));
+
+            Assert.EndsWith(" - " + Path.Combine(m_spec.Folder, "calls.xml"), editor.Text);
+        }
+
+        [Fact]
         public void APastedCopyIsValidatedLikeItsSource()
         {
             SelectRow(0);

@@ -1,9 +1,11 @@
 using System;
+using System.CodeDom.Compiler;
 using System.IO;
 using System.Linq;
 using System.Reflection;
 using POSDynamicXMLTest.Serialization;
 using POSDynamicXMLTest.TestEngine;
+using Microsoft.CSharp;
 using Xunit;
 
 namespace POSDynamicXMLTest.Tests
@@ -126,10 +128,15 @@ namespace POSDynamicXMLTest.Tests
         }
 
         [Fact]
-        public void CodeGenerationWritesTheCallsBesideTheSpec()
+        public void CodeGenerationWritesTheCallsBesideTheSpecAsAProgramThatRunsOnTheScale()
         {
             m_spec.Spec(SpecFolder.Scale, "<TEST COMMENT='t' TEST_CALLS='calls.xml'/>")
-                .Calls("calls.xml", SpecFolder.OpenClaimEnable + "<CALL><IN COMMAND='GetWeightUnit'/></CALL>");
+                .Calls("calls.xml", SpecFolder.OpenClaimEnable + "<CALL><IN COMMAND='GetWeightUnit'/></CALL>" +
+                    "<CALL><IN COMMAND='CheckEventStates' ARG1IN='10' ARG2IN='2' ARG3IN='1' ARG4IN='2001' ARG5IN='1' ARG6IN='0'/></CALL>" +
+                    "<CALL><IN COMMAND='CheckEventStates' ARG1IN='0' ARG2IN='4' ARG3IN='1' ARG4IN='-1' ARG5IN='0' ARG6IN='0'/></CALL>" +
+                    "<CALL><IN COMMAND='ResetEventStatistic' ARG1IN='1' ARG2IN='8' ARG3IN='-1'/></CALL>" +
+                    "<CALL><IN COMMAND='SetUnitPrice' ARG1IN='2.50'/></CALL>" +
+                    "<CALL><IN COMMAND='ReadWeight' ARG2IN='1000'/></CALL>");
             TestEngine.TestEngine engine = m_spec.Engine();
             engine.GenerateSourceCode = true;
 
@@ -141,6 +148,23 @@ namespace POSDynamicXMLTest.Tests
             Assert.Contains("Debug.Assert(0 == retVal", code);
             Assert.Contains("scale1.DeviceEnabled=true;", code);
             Assert.Contains("Int32 WeightUnit = scale1.WeightUnit;", code);
+
+            // Built against the scale stand-in under the interop library's class name, and run.
+            string stub = COMUtils.GetPath4InprocProgID(SpecFolder.Scale);
+            CompilerParameters options = new CompilerParameters(new[] { "System.dll", "System.Windows.Forms.dll", typeof(OposPOSScaleLib._IOPOSPOSScaleEvents).Assembly.Location, stub });
+            CompilerResults compiled = new CSharpCodeProvider().CompileAssemblyFromSource(options, code,
+                "namespace OposPOSScaleLib { class OPOSPOSScale : AxOposPOSScaleLib.AxOPOSPOSScale { } }");
+            Assert.Empty(compiled.Errors.Cast<CompilerError>().Where(error => !error.IsWarning).Select(error => error.ToString()));
+            ResolveEventHandler stubs = (sender, e) => e.Name.StartsWith("OposStubs,") ? Assembly.LoadFile(stub) : null;
+            AppDomain.CurrentDomain.AssemblyResolve += stubs;
+            try
+            {
+                compiled.CompiledAssembly.GetType("DalreRio.Program").GetMethod("Main", BindingFlags.Static | BindingFlags.NonPublic).Invoke(null, new object[] { new string[0] });
+            }
+            finally
+            {
+                AppDomain.CurrentDomain.AssemblyResolve -= stubs;
+            }
         }
 
         [Fact]
@@ -194,18 +218,20 @@ namespace POSDynamicXMLTest.Tests
                 .Calls("calls.xml", "<CALL><IN COMMAND='Frobnicate'/></CALL>" +
                     "<CALL><IN COMMAND='ClaimDevice' ARG1IN='soon'/></CALL>" +
                     "<CALL><IN COMMAND='SetTareWeight'/></CALL>" +
-                    "<CALL><IN COMMAND='Open' ARG1IN='IxnenorScale'/></CALL>");
+                    "<CALL><IN COMMAND='Open' ARG1IN='IxnenorScale'/></CALL>" +
+                    "<CALL><IN COMMAND='CheckEventStates' ARG1IN='soon'/></CALL>");
             TestEngine.TestEngine engine = m_spec.Engine();
             engine.InitializeSequence();
 
             ValidationEntry[] entries = engine.TestSequence.ValidateSpex().ToArray();
 
-            Assert.Equal(new[] { ValidationSeverity.Error, ValidationSeverity.Error, ValidationSeverity.Error, ValidationSeverity.Warning, ValidationSeverity.Warning },
+            Assert.Equal(new[] { ValidationSeverity.Error, ValidationSeverity.Error, ValidationSeverity.Error, ValidationSeverity.Warning, ValidationSeverity.Warning, ValidationSeverity.Error },
                 entries.Select(entry => entry.Severity).ToArray());
             Assert.Contains("missing.xml", entries[0].HintText);
             Assert.Contains("Frobnicate", entries[1].HintText);
             Assert.Contains("Parameter Timeout for method ClaimDevice has the wrong format", entries[2].HintText);
             Assert.Contains("Writable Property TareWeight is not assigned a value", entries[3].HintText);
+            Assert.Contains("Parameter waitTimeInMilliSeconds for method CheckEventStates has the wrong format", entries[5].HintText);
             Assert.Contains("No ProgID", new TestSequence().ValidateSpex().Single().HintText);
         }
 
@@ -233,10 +259,12 @@ namespace POSDynamicXMLTest.Tests
         public void AnUnknownProgIDIsAMissingComponent()
         {
             m_spec.Spec("Nobody.Control", "<TEST COMMENT='t'/>");
+            string currentDirectory = Environment.CurrentDirectory;
 
             ComponentNotPresentException missing = Assert.Throws<ComponentNotPresentException>(() => m_spec.Engine().Start());
 
             Assert.Equal("Nobody.Control", missing.ProgID);
+            Assert.Equal(currentDirectory, Environment.CurrentDirectory);
             Assert.Equal(1, RunProgram(m_spec.SpecFile));
         }
 

@@ -27,6 +27,7 @@ namespace POSDynamicXMLTest.Extension
         {
             frmProgress waitBox = new frmProgress(waitTimeInMilliSeconds, waitText);
             DialogResult waitResult = waitBox.ShowDialog();
+            waitBox.Dispose();
             if (waitResult != DialogResult.OK)
             {
                 string errorText = string.Format("Abgebrochen durch User: {0}", waitText);
@@ -60,7 +61,18 @@ namespace POSDynamicXMLTest.Extension
             System.Diagnostics.ProcessStartInfo progStartInfo = new System.Diagnostics.ProcessStartInfo(progPath, progArgs);
             m_processToWatch = new System.Diagnostics.Process();
             m_processToWatch.StartInfo = progStartInfo;
-            m_processToWatch.Start();
+            try
+            {
+                m_processToWatch.Start();
+            }
+            catch (Exception)
+            {
+                // A program that cannot be started leaves neither the progress form nor the
+                // process open; the form closes without its abort event, as after a normal end.
+                frmProg.TerminateSuccessfully();
+                m_processToWatch.Close();
+                throw;
+            }
 
             int timeToWaitInSeconds = 0;
 

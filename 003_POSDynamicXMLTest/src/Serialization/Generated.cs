@@ -352,7 +352,7 @@ namespace POSDynamicXMLTest.Serialization
                     catch (System.Exception ex)
                     {
                         exception = ex;
-                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (in)." + exception.ToString(), propertyInfo.Name), this.SourceFileName);
+                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (in).", propertyInfo.Name) + exception.ToString(), this.SourceFileName);
                         result.Add(entry);
                     }
                 }
@@ -375,7 +375,7 @@ namespace POSDynamicXMLTest.Serialization
                     catch (System.Exception ex)
                     {
                         exception = ex;
-                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (out)" + exception.ToString(), propertyInfo.Name), this.SourceFileName);
+                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (out)", propertyInfo.Name) + exception.ToString(), this.SourceFileName);
                         result.Add(entry);
                     }
                 }
@@ -391,8 +391,8 @@ namespace POSDynamicXMLTest.Serialization
                     System.Reflection.ParameterInfo parameter = parameters[parameterCount];
 
                     // A parameter marked both in and out is checked against both its input and its
-                    // expected value.
-                    if (parameter.IsIn)
+                    // expected value. A plain parameter carries neither mark and is an input.
+                    if (parameter.IsIn || !parameter.IsOut)
                     {
                         string argSetting = this.GetParameterEntry(parameterCount + 1, true);
                         try
@@ -402,7 +402,7 @@ namespace POSDynamicXMLTest.Serialization
                         catch (System.Exception ex)
                         {
                             exception = ex;
-                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} for method {1} has the wrong format (in)." + exception.ToString(), parameter.Name, methodInfo.Name), this.SourceFileName);
+                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} for method {1} has the wrong format (in).", parameter.Name, methodInfo.Name) + exception.ToString(), this.SourceFileName);
                             result.Add(entry);
                         }
                     }
@@ -416,7 +416,7 @@ namespace POSDynamicXMLTest.Serialization
                         catch (System.Exception ex)
                         {
                             exception = ex;
-                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} für Methode {1} has the wrong format (out.)" + exception.ToString(), parameter.Name, methodInfo.Name), this.SourceFileName);
+                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} für Methode {1} has the wrong format (out.)", parameter.Name, methodInfo.Name) + exception.ToString(), this.SourceFileName);
                             result.Add(entry);
                         }
                     }

@@ -445,9 +445,15 @@ namespace POSDynamicXMLTest.Serialization
                 settings.DtdProcessing = DtdProcessing.Ignore;
                 settings.XmlResolver = null;
                 XmlReader reader = XmlReader.Create(fs, settings);
-                calllist = (CallList)callSerializer.Deserialize(reader);
-                reader.Close();
-                fs.Close();
+                try
+                {
+                    calllist = (CallList)callSerializer.Deserialize(reader);
+                }
+                finally
+                {
+                    reader.Close();
+                    fs.Close();
+                }
                 // Deserialized calls have no engine, so the list gets this test's engine.
                 calllist.Engine = this.Engine;
             }

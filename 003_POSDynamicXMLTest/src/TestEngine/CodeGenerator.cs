@@ -82,9 +82,15 @@ namespace POSDynamicXMLTest.TestEngine
             WriteCodeLine("Smaller = 2", 3);
             WriteCodeLine("}", 2);
 
-            // The generated dictionary starts empty, and the handlers and counters index it
-            // directly.
-            WriteCodeLine("private static Dictionary<EEventType, List<int>> _eventHistory = new Dictionary<EEventType, List<int>>();", 2);
+            // The generated dictionary starts with an empty list per event type, so the handlers
+            // and counters can index it directly before the first event of a type arrives.
+            WriteCodeLine("private static Dictionary<EEventType, List<int>> _eventHistory = new Dictionary<EEventType, List<int>>()", 2);
+            WriteCodeLine("{", 2);
+            WriteCodeLine("{ EEventType.OutputComplete, new List<int>() },", 3);
+            WriteCodeLine("{ EEventType.StatusUpdate, new List<int>() },", 3);
+            WriteCodeLine("{ EEventType.ErrorEvent, new List<int>() },", 3);
+            WriteCodeLine("{ EEventType.DirectIOEvent, new List<int>() }", 3);
+            WriteCodeLine("};", 2);
             WriteCodeLine("private static void device_StatusUpdateEvent(int Data)", 2);
             WriteCodeLine("{", 2);
             WriteCodeLine("if (null == _eventHistory[EEventType.StatusUpdate])", 3);
@@ -240,16 +246,23 @@ namespace POSDynamicXMLTest.TestEngine
             WriteCodeLine(GetCodeControlType() + " " + GetCodeControlInstance(1) + " = new " + GetCodeControlType() + "();", 3);
             WriteCodeLine(GetCodeControlType() + " " + GetCodeControlInstance(2) + " = new " + GetCodeControlType() + "();", 3);
             WriteCodeLine("//attach handlers to events", 3);
-            // The handler delegates always use the printer library's event types, whatever control
-            // type is declared above.
-            WriteCodeLine(GetCodeControlInstance(1) + ".ErrorEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_ErrorEventEventHandler(device_ErrorEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(1) + ".StatusUpdateEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_StatusUpdateEventEventHandler(device_StatusUpdateEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(1) + ".OutputCompleteEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_OutputCompleteEventEventHandler(device_OutputCompleteEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(1) + ".DirectIOEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_DirectIOEventEventHandler(device_DirectIOEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(2) + ".ErrorEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_ErrorEventEventHandler(device_ErrorEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(2) + ".StatusUpdateEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_StatusUpdateEventEventHandler(device_StatusUpdateEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(2) + ".OutputCompleteEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_OutputCompleteEventEventHandler(device_OutputCompleteEvent);", 3);
-            WriteCodeLine(GetCodeControlInstance(2) + ".DirectIOEvent += new OposPOSPrinterLib._IOPOSPOSPrinterEvents_DirectIOEventEventHandler(device_DirectIOEvent);", 3);
+            // Only the events the control has are attached, each with the delegate type of the
+            // control's own event.
+            WriteEventHandlerAttachment(1, "ErrorEvent");
+            WriteEventHandlerAttachment(1, "StatusUpdateEvent");
+            WriteEventHandlerAttachment(1, "OutputCompleteEvent");
+            WriteEventHandlerAttachment(1, "DirectIOEvent");
+            WriteEventHandlerAttachment(2, "ErrorEvent");
+            WriteEventHandlerAttachment(2, "StatusUpdateEvent");
+            WriteEventHandlerAttachment(2, "OutputCompleteEvent");
+            WriteEventHandlerAttachment(2, "DirectIOEvent");
+        }
+        private void WriteEventHandlerAttachment(int instanceID, string eventName)
+        {
+            if (null != Engine.ComponentType.GetEvent(eventName))
+            {
+                WriteCodeLine(GetCodeControlInstance(instanceID) + "." + eventName + " += device_" + eventName + ";", 3);
+            }
         }
         private void WriteDisclaimer()
         {
@@ -344,8 +357,8 @@ namespace POSDynamicXMLTest.TestEngine
             else if (paramType.Name.StartsWith("String"))
             {
                 // Writes a verbatim literal, so backslashes need no escaping. A double quote
-                // inside the value is not doubled and would end the literal early.
-                retVal = "@" + (char)34 + paramValue.ToString() + (char)34;
+                // inside the value is doubled, as a verbatim literal requires.
+                retVal = "@" + (char)34 + paramValue.ToString().Replace("\"", "\"\"") + (char)34;
             }
             else if (paramType.Name.StartsWith("Bool"))
             {
@@ -359,10 +372,15 @@ namespace POSDynamicXMLTest.TestEngine
                     retVal = "false";
                 }
             }
+            else if (paramType.Name.StartsWith("Decimal"))
+            {
+                // A decimal literal needs the m suffix and a point as decimal separator.
+                retVal = ((decimal)paramValue).ToString(System.Globalization.CultureInfo.InvariantCulture) + "m";
+            }
             else
             {
                 // All other types rely on ToString giving a valid C# literal. This can fail for
-                // culture-formatted decimals or for enum names written without their type.
+                // enum names written without their type.
                 retVal = paramValue.ToString();
             }
             return retVal;
@@ -432,9 +450,9 @@ namespace POSDynamicXMLTest.TestEngine
             {
                 if (p.IsOut)
                 {
-                    // Out parameters are passed as ref. The variable was initialised above, which
-                    // ref requires.
-                    statement += "ref " + p.Name + ", ";
+                    // An in/out parameter is passed as ref, an out-only parameter as out. The
+                    // variable was initialised above, which ref requires.
+                    statement += (p.IsIn ? "ref " : "out ") + p.Name + ", ";
                 }
                 else
                 {

@@ -28,11 +28,11 @@ namespace POSDynamicXMLTest.TestEngine {
         private int _status = 0;
 
         /// <summary>
-        /// Unlike StatusUpdateStatistics, this passes EEventType.None to the base, so a data event
-        /// is not recorded under a distinct event type.
+        /// Like StatusUpdateStatistics, this passes its own event type, EEventType.DataEvent, to
+        /// the base, so the filters that match by event type find data events.
         /// </summary>
         public DataEventStatistics( int status )
-            : base( EEventType.None ) {
+            : base( EEventType.DataEvent ) {
             
                 _status = status;
         }
