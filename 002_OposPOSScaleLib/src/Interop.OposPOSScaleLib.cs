@@ -16,28 +16,9 @@ namespace OposPOSScaleLib
         /// </summary>
         private void Init()
         {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp = null;
-            // The 16 bytes are the interface ID of the outgoing event interface.
-            // FindConnectionPoint takes it by ref.
-            System.Guid g = new System.Guid(new byte[] {
-                        159,
-                        255,
-                        135,
-                        214,
-                        60,
-                        35,
-                        217,
-                        69,
-                        152,
-                        99,
-                        107,
-                        255,
-                        58,
-                        22,
-                        14,
-                        246});
-            m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmp));
+            // The interface ID of the outgoing event interface; FindConnectionPoint takes it by ref.
+            System.Guid eventInterfaceID = typeof(_IOPOSPOSScaleEvents).GUID;
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventInterfaceID, out m_ConnectionPoint);
             // One list holds the sinks for all four event kinds. Its count therefore covers every
             // subscription, not just those of one kind.
             m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -58,15 +39,13 @@ namespace OposPOSScaleLib
                 if ((m_ConnectionPoint == null)) {
                     Init();
                 }
-                _IOPOSPOSScaleEvents_SinkHelper tmp = new _IOPOSPOSScaleEvents_SinkHelper();
-                int tmp2 = 0;
+                _IOPOSPOSScaleEvents_SinkHelper sinkHelper = new _IOPOSPOSScaleEvents_SinkHelper();
                 // The cookie returned by Advise is the only way to Unadvise this sink later, so it
                 // is stored on the helper. If Advise throws, the helper is never added to the
                 // list.
-                m_ConnectionPoint.Advise(tmp, out tmp2);
-                tmp.m_dwCookie = tmp2;
-                tmp.m_DataEventDelegate = handler;
-                m_aEventSinkHelpers.Add(tmp);
+                m_ConnectionPoint.Advise(sinkHelper, out sinkHelper.m_dwCookie);
+                sinkHelper.m_DataEventDelegate = handler;
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally {
                 if (lockTaken) {
@@ -87,19 +66,19 @@ namespace OposPOSScaleLib
                 if ((m_aEventSinkHelpers != null)) {
                     // The count is taken before RemoveAt. A value of 1 therefore means the sink
                     // being removed was the last one of any kind.
-                    int tmp = m_aEventSinkHelpers.Count;
-                    int tmp2 = 0;
-                    if ((0 < tmp)) {
+                    int count = m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < count)) {
                         do  {
-                            _IOPOSPOSScaleEvents_SinkHelper tmp3 = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[tmp2]));
+                            _IOPOSPOSScaleEvents_SinkHelper sinkHelper = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[index]));
                             // Delegate.Equals compares target and method, so a separately built
                             // delegate for the same method still matches. Only the first match is
                             // removed, so each duplicate subscription needs its own remove.
-                            if (((tmp3.m_DataEventDelegate != null) 
-                                        && (((System.Delegate)(tmp3.m_DataEventDelegate)).Equals(handler) != false))) {
-                                m_aEventSinkHelpers.RemoveAt(tmp2);
-                                m_ConnectionPoint.Unadvise(tmp3.m_dwCookie);
-                                if ((tmp > 1)) {
+                            if (((sinkHelper.m_DataEventDelegate != null) 
+                                        && sinkHelper.m_DataEventDelegate.Equals(handler))) {
+                                m_aEventSinkHelpers.RemoveAt(index);
+                                m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                                if ((count > 1)) {
                                     break;
                                 }
                                 else {
@@ -112,9 +91,9 @@ namespace OposPOSScaleLib
                                     break;
                                 }
                             }
-                            tmp2 = (tmp2 + 1);
+                            index = (index + 1);
                         }
-                        while ((tmp2 < tmp));
+                        while ((index < count));
                     }
                 }
             }
@@ -136,12 +115,10 @@ namespace OposPOSScaleLib
                 if ((m_ConnectionPoint == null)) {
                     Init();
                 }
-                _IOPOSPOSScaleEvents_SinkHelper tmp = new _IOPOSPOSScaleEvents_SinkHelper();
-                int tmp2 = 0;
-                m_ConnectionPoint.Advise(tmp, out tmp2);
-                tmp.m_dwCookie = tmp2;
-                tmp.m_DirectIOEventDelegate = handler;
-                m_aEventSinkHelpers.Add(tmp);
+                _IOPOSPOSScaleEvents_SinkHelper sinkHelper = new _IOPOSPOSScaleEvents_SinkHelper();
+                m_ConnectionPoint.Advise(sinkHelper, out sinkHelper.m_dwCookie);
+                sinkHelper.m_DirectIOEventDelegate = handler;
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally {
                 if (lockTaken) {
@@ -160,16 +137,16 @@ namespace OposPOSScaleLib
             try {
                 Monitor.Enter(this, ref lockTaken);
                 if ((m_aEventSinkHelpers != null)) {
-                    int tmp = m_aEventSinkHelpers.Count;
-                    int tmp2 = 0;
-                    if ((0 < tmp)) {
+                    int count = m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < count)) {
                         do  {
-                            _IOPOSPOSScaleEvents_SinkHelper tmp3 = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[tmp2]));
-                            if (((tmp3.m_DirectIOEventDelegate != null) 
-                                        && (((System.Delegate)(tmp3.m_DirectIOEventDelegate)).Equals(handler) != false))) {
-                                m_aEventSinkHelpers.RemoveAt(tmp2);
-                                m_ConnectionPoint.Unadvise(tmp3.m_dwCookie);
-                                if ((tmp > 1)) {
+                            _IOPOSPOSScaleEvents_SinkHelper sinkHelper = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                            if (((sinkHelper.m_DirectIOEventDelegate != null) 
+                                        && sinkHelper.m_DirectIOEventDelegate.Equals(handler))) {
+                                m_aEventSinkHelpers.RemoveAt(index);
+                                m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                                if ((count > 1)) {
                                     break;
                                 }
                                 else {
@@ -179,9 +156,9 @@ namespace OposPOSScaleLib
                                     break;
                                 }
                             }
-                            tmp2 = (tmp2 + 1);
+                            index = (index + 1);
                         }
-                        while ((tmp2 < tmp));
+                        while ((index < count));
                     }
                 }
             }
@@ -203,12 +180,10 @@ namespace OposPOSScaleLib
                 if ((m_ConnectionPoint == null)) {
                     Init();
                 }
-                _IOPOSPOSScaleEvents_SinkHelper tmp = new _IOPOSPOSScaleEvents_SinkHelper();
-                int tmp2 = 0;
-                m_ConnectionPoint.Advise(tmp, out tmp2);
-                tmp.m_dwCookie = tmp2;
-                tmp.m_ErrorEventDelegate = handler;
-                m_aEventSinkHelpers.Add(tmp);
+                _IOPOSPOSScaleEvents_SinkHelper sinkHelper = new _IOPOSPOSScaleEvents_SinkHelper();
+                m_ConnectionPoint.Advise(sinkHelper, out sinkHelper.m_dwCookie);
+                sinkHelper.m_ErrorEventDelegate = handler;
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally {
                 if (lockTaken) {
@@ -226,16 +201,16 @@ namespace OposPOSScaleLib
             try {
                 Monitor.Enter(this, ref lockTaken);
                 if ((m_aEventSinkHelpers != null)) {
-                    int tmp = m_aEventSinkHelpers.Count;
-                    int tmp2 = 0;
-                    if ((0 < tmp)) {
+                    int count = m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < count)) {
                         do  {
-                            _IOPOSPOSScaleEvents_SinkHelper tmp3 = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[tmp2]));
-                            if (((tmp3.m_ErrorEventDelegate != null) 
-                                        && (((System.Delegate)(tmp3.m_ErrorEventDelegate)).Equals(handler) != false))) {
-                                m_aEventSinkHelpers.RemoveAt(tmp2);
-                                m_ConnectionPoint.Unadvise(tmp3.m_dwCookie);
-                                if ((tmp > 1)) {
+                            _IOPOSPOSScaleEvents_SinkHelper sinkHelper = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                            if (((sinkHelper.m_ErrorEventDelegate != null) 
+                                        && sinkHelper.m_ErrorEventDelegate.Equals(handler))) {
+                                m_aEventSinkHelpers.RemoveAt(index);
+                                m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                                if ((count > 1)) {
                                     break;
                                 }
                                 else {
@@ -245,9 +220,9 @@ namespace OposPOSScaleLib
                                     break;
                                 }
                             }
-                            tmp2 = (tmp2 + 1);
+                            index = (index + 1);
                         }
-                        while ((tmp2 < tmp));
+                        while ((index < count));
                     }
                 }
             }
@@ -269,12 +244,10 @@ namespace OposPOSScaleLib
                 if ((m_ConnectionPoint == null)) {
                     Init();
                 }
-                _IOPOSPOSScaleEvents_SinkHelper tmp = new _IOPOSPOSScaleEvents_SinkHelper();
-                int tmp2 = 0;
-                m_ConnectionPoint.Advise(tmp, out tmp2);
-                tmp.m_dwCookie = tmp2;
-                tmp.m_StatusUpdateEventDelegate = handler;
-                m_aEventSinkHelpers.Add(tmp);
+                _IOPOSPOSScaleEvents_SinkHelper sinkHelper = new _IOPOSPOSScaleEvents_SinkHelper();
+                m_ConnectionPoint.Advise(sinkHelper, out sinkHelper.m_dwCookie);
+                sinkHelper.m_StatusUpdateEventDelegate = handler;
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally {
                 if (lockTaken) {
@@ -292,16 +265,16 @@ namespace OposPOSScaleLib
             try {
                 Monitor.Enter(this, ref lockTaken);
                 if ((m_aEventSinkHelpers != null)) {
-                    int tmp = m_aEventSinkHelpers.Count;
-                    int tmp2 = 0;
-                    if ((0 < tmp)) {
+                    int count = m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < count)) {
                         do  {
-                            _IOPOSPOSScaleEvents_SinkHelper tmp3 = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[tmp2]));
-                            if (((tmp3.m_StatusUpdateEventDelegate != null) 
-                                        && (((System.Delegate)(tmp3.m_StatusUpdateEventDelegate)).Equals(handler) != false))) {
-                                m_aEventSinkHelpers.RemoveAt(tmp2);
-                                m_ConnectionPoint.Unadvise(tmp3.m_dwCookie);
-                                if ((tmp > 1)) {
+                            _IOPOSPOSScaleEvents_SinkHelper sinkHelper = ((_IOPOSPOSScaleEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                            if (((sinkHelper.m_StatusUpdateEventDelegate != null) 
+                                        && sinkHelper.m_StatusUpdateEventDelegate.Equals(handler))) {
+                                m_aEventSinkHelpers.RemoveAt(index);
+                                m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                                if ((count > 1)) {
                                     break;
                                 }
                                 else {
@@ -311,9 +284,9 @@ namespace OposPOSScaleLib
                                     break;
                                 }
                             }
-                            tmp2 = (tmp2 + 1);
+                            index = (index + 1);
                         }
-                        while ((tmp2 < tmp));
+                        while ((index < count));
                     }
                 }
             }
@@ -350,8 +323,7 @@ namespace OposPOSScaleLib
         /// </summary>
         private void Init()
         {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp = null;
-            System.Guid g = new System.Guid(new byte[] {
+            System.Guid eventInterfaceID = new System.Guid(new byte[] {
                         98,
                         136,
                         255,
@@ -368,8 +340,7 @@ namespace OposPOSScaleLib
                         146,
                         15,
                         131});
-            m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmp));
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventInterfaceID, out m_ConnectionPoint);
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
