@@ -106,11 +106,11 @@ namespace POSDynamicXMLTest.TestEngine {
             if (instanceID > 2) return;
 
             List<EventStatistics> removeEventStatistics = new List<EventStatistics>();
-            foreach (EventStatistics currEvolementStatistic in _eventStatistics[instanceID]) {
+            foreach (EventStatistics currEventStatistic in _eventStatistics[instanceID]) {
                 // A record is selected when all of its type bits are contained in evType, so a
                 // combined flag value removes several types at once.
-                if ((evType & currEvolementStatistic.EventType) == currEvolementStatistic.EventType) {
-                    removeEventStatistics.Add(currEvolementStatistic);
+                if ((evType & currEventStatistic.EventType) == currEventStatistic.EventType) {
+                    removeEventStatistics.Add(currEventStatistic);
                 }
             }
 
@@ -125,8 +125,8 @@ namespace POSDynamicXMLTest.TestEngine {
             if (instanceID > 2) return;
 
             List<EventStatistics> removeEventStatistics = new List<EventStatistics>();
-            foreach (EventStatistics currEvolementStatistic in _eventStatistics[instanceID]) {
-                if ((evType & currEvolementStatistic.EventType) == currEvolementStatistic.EventType) {
+            foreach (EventStatistics currEventStatistic in _eventStatistics[instanceID]) {
+                if ((evType & currEventStatistic.EventType) == currEventStatistic.EventType) {
                     bool eventDataEqual = false;
                     // The data compare only runs for a single type or All; for a combined flag
                     // value no case matches and nothing is removed.
@@ -135,25 +135,25 @@ namespace POSDynamicXMLTest.TestEngine {
                             eventDataEqual = true;
                             break;
                         case EEventType.DirectIOEvent:
-                            eventDataEqual = (currEvolementStatistic is DirectIOEventStatistics && 
-                                ((DirectIOEventStatistics) currEvolementStatistic).EventNumber == instanceData);
+                            eventDataEqual = (currEventStatistic is DirectIOEventStatistics && 
+                                ((DirectIOEventStatistics) currEventStatistic).EventNumber == instanceData);
                             break;
                         case EEventType.ErrorEvent:
-                            eventDataEqual = (currEvolementStatistic is ErrorEventStatistics &&
-                                ((ErrorEventStatistics) currEvolementStatistic).ResultCode == instanceData);
+                            eventDataEqual = (currEventStatistic is ErrorEventStatistics &&
+                                ((ErrorEventStatistics) currEventStatistic).ResultCode == instanceData);
                             break;
                         case EEventType.OutputComplete:
-                            eventDataEqual = (currEvolementStatistic is OutputCompleteStatistics &&
-                                ((OutputCompleteStatistics) currEvolementStatistic).OutputID == instanceData);
+                            eventDataEqual = (currEventStatistic is OutputCompleteStatistics &&
+                                ((OutputCompleteStatistics) currEventStatistic).OutputID == instanceData);
                             break;
                         case EEventType.StatusUpdate:
-                            eventDataEqual = (currEvolementStatistic is StatusUpdateStatistics &&
-                                ((StatusUpdateStatistics) currEvolementStatistic).Status == instanceData);
+                            eventDataEqual = (currEventStatistic is StatusUpdateStatistics &&
+                                ((StatusUpdateStatistics) currEventStatistic).Status == instanceData);
                             break;
                     }
 
                     if (eventDataEqual) {
-                        removeEventStatistics.Add(currEvolementStatistic);
+                        removeEventStatistics.Add(currEventStatistic);
                     }
                 }
             }
@@ -187,10 +187,10 @@ namespace POSDynamicXMLTest.TestEngine {
             int returnValue = 0;
             if (instanceID > 2) return returnValue;
 
-            foreach (EventStatistics currEvolementStatistic in _eventStatistics[instanceID]) {
+            foreach (EventStatistics currEventStatistic in _eventStatistics[instanceID]) {
                 // Unlike the other filters this needs an exact type match, so a combined flag
                 // value counts only All or that exact value.
-                if (currEvolementStatistic.EventType == evType ||
+                if (currEventStatistic.EventType == evType ||
                     evType == EEventType.All) {
                     returnValue++;
                 }
@@ -202,8 +202,8 @@ namespace POSDynamicXMLTest.TestEngine {
             int returnValue = 0;
             if (instanceID > 2) return returnValue;
 
-            foreach (EventStatistics currEvolementStatistic in _eventStatistics[instanceID]) {
-                if ((evType & currEvolementStatistic.EventType) == currEvolementStatistic.EventType) {
+            foreach (EventStatistics currEventStatistic in _eventStatistics[instanceID]) {
+                if ((evType & currEventStatistic.EventType) == currEventStatistic.EventType) {
                     bool eventDataEqual = false;
                     // For All every matching record is counted at once and eventDataEqual stays
                     // false, so nothing is counted twice.
@@ -212,20 +212,20 @@ namespace POSDynamicXMLTest.TestEngine {
                             returnValue++;
                             break;
                         case EEventType.DirectIOEvent:
-                            eventDataEqual = (currEvolementStatistic is DirectIOEventStatistics &&
-                                ((DirectIOEventStatistics)currEvolementStatistic).EventNumber == instanceData);
+                            eventDataEqual = (currEventStatistic is DirectIOEventStatistics &&
+                                ((DirectIOEventStatistics)currEventStatistic).EventNumber == instanceData);
                             break;
                         case EEventType.ErrorEvent:
-                            eventDataEqual = (currEvolementStatistic is ErrorEventStatistics &&
-                                ((ErrorEventStatistics)currEvolementStatistic).ResultCode == instanceData);
+                            eventDataEqual = (currEventStatistic is ErrorEventStatistics &&
+                                ((ErrorEventStatistics)currEventStatistic).ResultCode == instanceData);
                             break;
                         case EEventType.OutputComplete:
-                            eventDataEqual = (currEvolementStatistic is OutputCompleteStatistics &&
-                                ((OutputCompleteStatistics)currEvolementStatistic).OutputID == instanceData);
+                            eventDataEqual = (currEventStatistic is OutputCompleteStatistics &&
+                                ((OutputCompleteStatistics)currEventStatistic).OutputID == instanceData);
                             break;
                         case EEventType.StatusUpdate:
-                            eventDataEqual = (currEvolementStatistic is StatusUpdateStatistics &&
-                                ((StatusUpdateStatistics)currEvolementStatistic).Status == instanceData);
+                            eventDataEqual = (currEventStatistic is StatusUpdateStatistics &&
+                                ((StatusUpdateStatistics)currEventStatistic).Status == instanceData);
                             break;
                     }
 
