@@ -221,7 +221,6 @@ namespace POSDynamicXMLTest.Serialization
         /// </summary>
         internal void SetParameterEntry(int parameterNumber, bool isInParameter, string parameterValue)
         {
-            string parameterName = string.Empty;
             string fullyQualifiedParameter = string.Empty;
             System.Reflection.PropertyInfo valueProperty = null;
 
@@ -290,8 +289,6 @@ namespace POSDynamicXMLTest.Serialization
             System.Reflection.MethodInfo methodInfo = null;
             System.Reflection.PropertyInfo propertyInfo = null;
             TestEngine.ValidationEntry entry;
-            object typeConversionCheck;
-            System.Exception exception;
 
             
             if (this.IsTestExtensionMethod)
@@ -346,13 +343,12 @@ namespace POSDynamicXMLTest.Serialization
                         }
                         else
                         {
-                            typeConversionCheck = this.Engine.GetValue4Type(propertyInfo.PropertyType, this.InParams.Arg1IN);
+                            this.Engine.GetValue4Type(propertyInfo.PropertyType, this.InParams.Arg1IN);
                         }
                     }
                     catch (System.Exception ex)
                     {
-                        exception = ex;
-                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (in).", propertyInfo.Name) + exception.ToString(), this.SourceFileName);
+                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (in).", propertyInfo.Name) + ex.ToString(), this.SourceFileName);
                         result.Add(entry);
                     }
                 }
@@ -369,13 +365,12 @@ namespace POSDynamicXMLTest.Serialization
                         }
                         else
                         {
-                            typeConversionCheck = this.Engine.GetValue4Type(propertyInfo.PropertyType, this.Response.ExpectedArg1Out);
+                            this.Engine.GetValue4Type(propertyInfo.PropertyType, this.Response.ExpectedArg1Out);
                         }
                     }
                     catch (System.Exception ex)
                     {
-                        exception = ex;
-                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (out)", propertyInfo.Name) + exception.ToString(), this.SourceFileName);
+                        entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Property {0} has the wrong format (out)", propertyInfo.Name) + ex.ToString(), this.SourceFileName);
                         result.Add(entry);
                     }
                 }
@@ -397,12 +392,11 @@ namespace POSDynamicXMLTest.Serialization
                         string argSetting = this.GetParameterEntry(parameterCount + 1, true);
                         try
                         {
-                            typeConversionCheck = this.Engine.GetValue4Type(parameter.ParameterType, argSetting);
+                            this.Engine.GetValue4Type(parameter.ParameterType, argSetting);
                         }
                         catch (System.Exception ex)
                         {
-                            exception = ex;
-                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} for method {1} has the wrong format (in).", parameter.Name, methodInfo.Name) + exception.ToString(), this.SourceFileName);
+                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} for method {1} has the wrong format (in).", parameter.Name, methodInfo.Name) + ex.ToString(), this.SourceFileName);
                             result.Add(entry);
                         }
                     }
@@ -411,12 +405,11 @@ namespace POSDynamicXMLTest.Serialization
                         string argSetting = this.GetParameterEntry(parameterCount + 1, false);
                         try
                         {
-                            typeConversionCheck = this.Engine.GetValue4Type(parameter.ParameterType, argSetting);
+                            this.Engine.GetValue4Type(parameter.ParameterType, argSetting);
                         }
                         catch (System.Exception ex)
                         {
-                            exception = ex;
-                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} für Methode {1} has the wrong format (out.)", parameter.Name, methodInfo.Name) + exception.ToString(), this.SourceFileName);
+                            entry = new TestEngine.ValidationEntry(TestEngine.ValidationSeverity.Error, string.Format("Parameter {0} für Methode {1} has the wrong format (out.)", parameter.Name, methodInfo.Name) + ex.ToString(), this.SourceFileName);
                             result.Add(entry);
                         }
                     }
