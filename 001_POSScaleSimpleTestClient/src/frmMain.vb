@@ -37,15 +37,15 @@ Public Class frmMain
             txtLastResult.Text += extResCode.ToString
         End If
 
-        Dim returnedCode2 As Integer = 0
+        Dim returnedCode As Integer = 0
         Dim returnedString As String = ""
         ' This must stay after the ResultCodeExtended read above. Like every OPOS method, DirectIO
         ' sets the control's result codes itself, so reading them later would report this call
         ' instead of the caller's. Its int and string replies overwrite the Int-Data Out and error
         ' boxes.
-        ucOposCtrl.DirectIO(10000, returnedCode2, returnedString)
+        ucOposCtrl.DirectIO(10000, returnedCode, returnedString)
 
-        txtIntDataOut.Text = returnedCode2.ToString
+        txtIntDataOut.Text = returnedCode.ToString
         txtError.Text = returnedString
 
         If result = 0 Then
@@ -429,7 +429,7 @@ Public Class frmMain
         txtResult.Text = resstr
     End Sub
 
-    Private Sub cmdSetTareWeight_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetTareWeight.Click
+    Private Sub cmdSetTareWeight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetTareWeight.Click
         ClrLastResult()
         Try
             ' The tare must be a whole number. Any parse failure, including overflow, shows the
@@ -459,7 +459,7 @@ Public Class frmMain
         SetLastResult(resCode)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetMinimumWeight.Click
+    Private Sub GetMinimumWeight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetMinimumWeight.Click
         Dim resstr As String
         resstr = "GetMinimumWeight:" + Format(ucOposCtrl.MinimumWeight, "")
         txtResult.Text = resstr

@@ -63,7 +63,7 @@ Public Class FrmMainTests
     Public Sub LiveWeightIsThePlatterLessTheTare()
         OpenClaimEnable()
         form.txtTareWeight.Text = "250"
-        Click("cmdSetTareWeight_Click_1")
+        Click("cmdSetTareWeight_Click")
         Click("cmdLiveWeight_Click")
         Assert.Equal("1,250 kg", form.txtResult.Text)
         Click("GetTare_Click")
@@ -113,7 +113,7 @@ Public Class FrmMainTests
         Click("cmdSetUnitPrice_Click")
         Assert.Equal("+++ Wrong Input Format", form.txtError.Text)
         form.txtTareWeight.Text = "99999999999"
-        Click("cmdSetTareWeight_Click_1")
+        Click("cmdSetTareWeight_Click")
         Assert.Equal("+++ Wrong Input Format", form.txtError.Text)
         Assert.Equal(0D, form.ucOposCtrl.UnitPrice)
         Assert.Equal(0, form.ucOposCtrl.TareWeight)
@@ -155,7 +155,7 @@ Public Class FrmMainTests
         form.txtUnitPrice.Text = "2"
         Click("cmdSetUnitPrice_Click")
         form.txtTareWeight.Text = "500"
-        Click("cmdSetTareWeight_Click_1")
+        Click("cmdSetTareWeight_Click")
         Click("DoPriceCalculating_Click")
         Assert.Equal("weight:1000 tare:500 unitPrice:2 unitPriceX:117.11 weightUnitX:2 weightNumeratorX:1 weightDenominatorX:10 price:2",
                      form.txtResult.Text)
