@@ -61,21 +61,9 @@ namespace POSDynamicXMLTest.Serialization
         }
 
 
-        /// <summary>
-        /// The old file is deleted first so that a shorter new document leaves no trailing bytes
-        /// from the previous one.
-        /// </summary>
         public void Persist(string fileAndPath)
         {
-            XmlSerializer serializer = new XmlSerializer(typeof(CallList));
-            if (System.IO.File.Exists(fileAndPath))
-            {
-                System.IO.File.Delete(fileAndPath);
-            }
-            // The stream is not closed if Serialize throws.
-            System.IO.FileStream aFile = new System.IO.FileStream(fileAndPath, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write);
-            serializer.Serialize(aFile, this);
-            aFile.Close();
+            XmlFile.Write(this, fileAndPath);
         }
 
         [System.Xml.Serialization.XmlIgnore()]

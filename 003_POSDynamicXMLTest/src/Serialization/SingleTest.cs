@@ -437,23 +437,7 @@ namespace POSDynamicXMLTest.Serialization
             // must be set, or this check throws when the file is missing.
             if (File.Exists(path) || this.Engine.Status == EngingeStatus.Running)
             {
-                XmlSerializer callSerializer = new XmlSerializer(typeof(CallList));
-                FileStream fs = new FileStream(path, FileMode.Open, FileAccess.Read);
-                XmlReaderSettings settings = new XmlReaderSettings();
-                // Ignoring the DTD and clearing the resolver stops the script from loading
-                // external entities or documents.
-                settings.DtdProcessing = DtdProcessing.Ignore;
-                settings.XmlResolver = null;
-                XmlReader reader = XmlReader.Create(fs, settings);
-                try
-                {
-                    calllist = (CallList)callSerializer.Deserialize(reader);
-                }
-                finally
-                {
-                    reader.Close();
-                    fs.Close();
-                }
+                calllist = XmlFile.Read<CallList>(path);
                 // Deserialized calls have no engine, so the list gets this test's engine.
                 calllist.Engine = this.Engine;
             }

@@ -57,19 +57,9 @@ namespace POSDynamicXMLTest.Serialization
             return result;
         }
 
-        /// <summary>
-        /// Same as CallList.Persist: the old file is deleted first.
-        /// </summary>
         public void Persist(string fileAndPath)
         {
-            XmlSerializer serializer = new XmlSerializer(typeof(TestSequence));
-            if (System.IO.File.Exists(fileAndPath))
-            {
-                System.IO.File.Delete(fileAndPath);
-            }
-            System.IO.FileStream aFile = new System.IO.FileStream(fileAndPath, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write);
-            serializer.Serialize(aFile, this);
-            aFile.Close();
+            XmlFile.Write(this, fileAndPath);
         }
     }
 }

@@ -5,8 +5,6 @@ using System.IO;
 using System.Reflection;
 using System.Text;
 using System.Windows.Forms;
-using System.Xml;
-using System.Xml.Serialization;
 using POSDynamicXMLTest.Extension;
 using POSDynamicXMLTest.Serialization;
 
@@ -119,21 +117,7 @@ namespace POSDynamicXMLTest.TestEngine
         {
             if (File.Exists(m_testDefinitionFile))
             {
-                XmlSerializer serializer = new XmlSerializer(typeof(TestSequence));
-                FileStream fs = new FileStream(m_testDefinitionFile, FileMode.Open, FileAccess.Read);
-                XmlReaderSettings settings = new XmlReaderSettings();
-                settings.DtdProcessing = DtdProcessing.Ignore;
-                settings.XmlResolver = null;
-                XmlReader reader = XmlReader.Create(fs, settings);
-                try
-                {
-                    m_testSequence = (TestSequence)serializer.Deserialize(reader);
-                }
-                finally
-                {
-                    reader.Close();
-                    fs.Close();
-                }
+                m_testSequence = XmlFile.Read<TestSequence>(m_testDefinitionFile);
             }
             else
             {
