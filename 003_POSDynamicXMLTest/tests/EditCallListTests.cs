@@ -1,6 +1,5 @@
 using System;
 using System.IO;
-using System.Reflection;
 using System.Windows.Forms;
 using System.Xml.Serialization;
 using POSDynamicXMLTest.Serialization;
@@ -40,12 +39,12 @@ namespace POSDynamicXMLTest.Tests
 
         private T Control<T>(string name)
         {
-            return (T)typeof(frmEditCallList).GetField(name, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(m_form);
+            return FormMembers.Control<T>(m_form, name);
         }
 
         private void Click(string handler)
         {
-            typeof(frmEditCallList).GetMethod(handler, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(m_form, new object[] { m_form, EventArgs.Empty });
+            FormMembers.Click(m_form, handler);
         }
 
         [Fact]

@@ -1,7 +1,6 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using System.Xml.Serialization;
 using POSDynamicXMLTest.Serialization;
@@ -41,12 +40,12 @@ namespace POSDynamicXMLTest.Tests
 
         private T Control<T>(string name)
         {
-            return (T)typeof(frmEditSpex).GetField(name, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(m_form);
+            return FormMembers.Control<T>(m_form, name);
         }
 
         private void Click(string handler)
         {
-            typeof(frmEditSpex).GetMethod(handler, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(m_form, new object[] { m_form, EventArgs.Empty });
+            FormMembers.Click(m_form, handler);
         }
 
         private void SelectRow(int row)
@@ -111,8 +110,7 @@ namespace POSDynamicXMLTest.Tests
 
             Click("cmdValidate_Click");
 
-            ListView findings = (ListView)typeof(frmValidate).GetField("lvwResults", BindingFlags.Instance | BindingFlags.NonPublic)
-                .GetValue(Application.OpenForms.OfType<frmValidate>().Single());
+            ListView findings = FormMembers.Control<ListView>(Application.OpenForms.OfType<frmValidate>().Single(), "lvwResults");
             Assert.Equal(2, findings.Items.Cast<ListViewItem>().Count(item => item.SubItems[1].Text.Contains("Frobnicate")));
         }
     }

@@ -1,5 +1,4 @@
 using System;
-using System.Reflection;
 using System.Windows.Forms;
 using Xunit;
 
@@ -20,10 +19,9 @@ namespace POSDynamicXMLTest.Tests
         [Fact]
         public void EditWithoutASpecificationPathShowsAMessage()
         {
-            ((TextBox)typeof(frmMain).GetField("txtTestFilePath", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(m_form)).Text = "";
-            MethodInfo edit = typeof(frmMain).GetMethod("cmdEditSpex_Click", BindingFlags.Instance | BindingFlags.NonPublic);
+            FormMembers.Control<TextBox>(m_form, "txtTestFilePath").Text = "";
 
-            Form message = Assert.Single(ModalWindows.CloseEach(() => edit.Invoke(m_form, new object[] { m_form, EventArgs.Empty })));
+            Form message = Assert.Single(ModalWindows.CloseEach(() => FormMembers.Click(m_form, "cmdEditSpex_Click")));
 
             Assert.IsNotType<frmEditSpex>(message);
         }
