@@ -57,12 +57,12 @@ namespace AxOposPOSScaleLib
 
         public int ServiceObjectVersion
         {
-            get { return m_state.Require(1) == 0 ? 1014000 : 0; }
+            get { return m_state.Require(1) == DeviceState.Success ? 1014000 : 0; }
         }
 
         public string ServiceObjectDescription
         {
-            get { return m_state.Require(1) == 0 ? "OPOS scale service object stand-in" : string.Empty; }
+            get { return m_state.Require(1) == DeviceState.Success ? "OPOS scale service object stand-in" : string.Empty; }
         }
 
         public int ResultCode
@@ -134,7 +134,7 @@ namespace AxOposPOSScaleLib
             get { return Read(m_unitPrice); }
             set
             {
-                if (m_state.Require(3) == 0) m_unitPrice = value;
+                if (m_state.Require(3) == DeviceState.Success) m_unitPrice = value;
             }
         }
 
@@ -143,29 +143,29 @@ namespace AxOposPOSScaleLib
             get { return Read(m_tareWeight); }
             set
             {
-                if (m_state.Require(3) == 0) m_tareWeight = value;
+                if (m_state.Require(3) == DeviceState.Success) m_tareWeight = value;
             }
         }
 
         public int ScaleLiveWeight
         {
-            get { return m_state.Require(3) == 0 ? NetWeight : 0; }
+            get { return m_state.Require(3) == DeviceState.Success ? NetWeight : 0; }
         }
 
         public decimal SalesPrice
         {
-            get { return m_state.Require(3) == 0 ? Price : 0m; }
+            get { return m_state.Require(3) == DeviceState.Success ? Price : 0m; }
         }
 
         public int ReadWeight(out int pWeightData, [In] int Timeout)
         {
-            pWeightData = m_state.Require(3) == 0 ? NetWeight : 0;
+            pWeightData = m_state.Require(3) == DeviceState.Success ? NetWeight : 0;
             return m_state.ResultCode;
         }
 
         public int ReadLiveWeightWithTare(out int pWeightData, out int pTare, [In] int Timeout)
         {
-            bool enabled = m_state.Require(3) == 0;
+            bool enabled = m_state.Require(3) == DeviceState.Success;
             pWeightData = enabled ? NetWeight : 0;
             pTare = enabled ? m_tareWeight : 0;
             return m_state.ResultCode;
@@ -174,7 +174,7 @@ namespace AxOposPOSScaleLib
         public int DoPriceCalculating(out int pWeightValue, out int pTare, out decimal pUnitPrice, out decimal pUnitPriceX,
             out int pWeightUnitX, out int pWeightNumeratorX, out int pWeightDenominatorX, out decimal pPrice, [In] int Timeout)
         {
-            bool enabled = m_state.Require(3) == 0;
+            bool enabled = m_state.Require(3) == DeviceState.Success;
             pWeightValue = enabled ? NetWeight : 0;
             pTare = enabled ? m_tareWeight : 0;
             pUnitPrice = enabled ? m_unitPrice : 0m;
@@ -188,7 +188,7 @@ namespace AxOposPOSScaleLib
 
         public int SetUnitPriceWithWeightUnit([In] decimal UnitPrice, [In] int WeightUnit, [In] int WeightNumerator, [In] int WeightDenominator)
         {
-            if (m_state.Require(3) == 0)
+            if (m_state.Require(3) == DeviceState.Success)
             {
                 m_unitPriceX = UnitPrice;
                 m_weightUnitX = WeightUnit;
@@ -225,7 +225,7 @@ namespace AxOposPOSScaleLib
 
         public int DisplayText([In] string Data)
         {
-            if (m_state.Require(3) == 0 && Data.Length > MaxDisplayTextChars)
+            if (m_state.Require(3) == DeviceState.Success && Data.Length > MaxDisplayTextChars)
             {
                 return m_state.Set(DeviceState.Illegal);
             }
@@ -256,7 +256,7 @@ namespace AxOposPOSScaleLib
 
         public int CheckHealth([In] int Level)
         {
-            if (m_state.Require(3) == 0)
+            if (m_state.Require(3) == DeviceState.Success)
             {
                 m_checkHealthText = "CheckHealth level " + Level + ": OK";
             }
@@ -278,7 +278,7 @@ namespace AxOposPOSScaleLib
 
         private T Read<T>(T value)
         {
-            return m_state.Require(1) == 0 ? value : default(T);
+            return m_state.Require(1) == DeviceState.Success ? value : default(T);
         }
 
         private static int EnvironmentNumber(string name, int defaultValue)
